@@ -1,0 +1,97 @@
+' Drives frmMain as the program does: the form is shown, its controls are found by name and
+' its private members are called by reflection. Needs an X display (Xvfb).
+Public Class FrmMainTests
+    Implements IDisposable
+
+    Private ReadOnly form As New wld2tab.frmMain
+    Private ReadOnly folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+
+    Public Sub New()
+        IO.Directory.CreateDirectory(folder)
+        form.Show()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        form.Dispose()
+        IO.Directory.Delete(folder, True)
+    End Sub
+
+    Private Function Find(Of T As Control)(ByVal name As String) As T
+        Return DirectCast(form.Controls.Find(name, True)(0), T)
+    End Function
+
+    Private Function CallPrivate(ByVal name As String, ParamArray args() As Object) As Object
+        Return GetType(wld2tab.frmMain).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, args)
+    End Function
+
+    Private Function WriteWorld(ByVal image As String, ByVal world As String) As String
+        Dim path As String = IO.Path.Combine(folder, image)
+        IO.File.WriteAllText(IO.Path.ChangeExtension(path, world), "2" & vbLf & "0" & vbLf & "0" & vbLf & "-2" & vbLf & "1000" & vbLf & "5000" & vbLf)
+        Return path
+    End Function
+
+    <Fact>
+    Public Sub StartFillsBothListsFromTheCatalogue()
+        Dim groups = Find(Of ComboBox)("cmbCSGroup")
+        Dim names = Find(Of ComboBox)("cmbCSName")
+        Assert.Equal(3, groups.Items.Count)
+        Assert.Equal("Longitude / Latitude", groups.Text)
+        Assert.Equal("Longitude / Latitude (WGS 84)", names.Text)
+        Assert.Equal(2, names.Items.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ChoosingACategoryListsOnlyItsCoordinateSystems()
+        Dim names = Find(Of ComboBox)("cmbCSName")
+        Find(Of ComboBox)("cmbCSGroup").SelectedIndex = 2
+        Assert.Equal({"Non-Earth (meters)", "Non-Earth (feet)"}, names.Items.Cast(Of Object).Select(Function(o) o.ToString()))
+        Assert.Equal(0, names.SelectedIndex)
+    End Sub
+
+    <Fact>
+    Public Sub OpeningReadsTheWorldFileBesideTheImage()
+        Dim wld = DirectCast(CallPrivate("GetWorldFile", WriteWorld("map.tif", ".tfw")), wld2tab.WorldFile)
+        Assert.True(wld.Valid)
+        Assert.Equal({2.0, 0, 0, -2.0, 1000.0, 5000.0}, {wld.XRes, wld.XRot, wld.YRot, wld.YRes, wld.X, wld.Y})
+        Assert.False(DirectCast(CallPrivate("GetWorldFile", IO.Path.Combine(folder, "none.tif")), wld2tab.WorldFile).Valid)
+    End Sub
+
+    <Fact>
+    Public Sub CreateTabWritesTheTabBesideTheImage()
+        Dim path As String = WriteWorld("map.jpg", ".jgw")
+        Dim img As New wld2tab.IMG(path) With {.Width = 100, .Height = 50}
+        img.Wld = DirectCast(CallPrivate("GetWorldFile", path), wld2tab.WorldFile)
+        Dim images As New Collection
+        images.Add(img)
+        GetType(wld2tab.frmMain).GetField("IMGColl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(form, images)
+        Find(Of ComboBox)("cmbCSGroup").SelectedIndex = 1
+        Find(Of Button)("cmdCreateTab").PerformClick()
+
+        Dim tab As String = IO.File.ReadAllText(IO.Path.Combine(folder, "map.tab"))
+        Assert.Contains("File ""map.jpg""", tab)
+        Assert.Contains("(999,5001) (0,0) Label ""Point 1""," & vbCrLf, tab)
+        Assert.Contains("(1199,5001) (100,0) Label ""Point 2""," & vbCrLf, tab)
+        Assert.Contains("(999,4901) (0,50) Label ""Point 3""," & vbCrLf, tab)
+        Assert.Contains("(1199,4901) (100,50) Label ""Point 4""" & vbCrLf, tab)
+        Assert.EndsWith("CoordSys Earth Projection  8, 104, ""m"", 39, 0, 0.9996, 500000, 0" & vbCrLf & "Units ""m""" & vbCrLf, tab)
+        Assert.Equal("Done.", Find(Of Label)("lblFiles").Text)
+    End Sub
+
+    <Fact>
+    Public Sub CoordSysFollowsTheProjectionType()
+        Assert.Equal("CoordSys NonEarth Units ""ft""" & vbCrLf & "Units ""ft""", CallPrivate("GetCoordSys", """Non-Earth (feet)"", 0, 3"))
+        Assert.Equal("CoordSys Earth Projection  1, 104" & vbCrLf & "Units ""degree""", CallPrivate("GetCoordSys", """Longitude / Latitude (WGS 84)"", 1, 104"))
+        Assert.Equal("CoordSys Earth Projection  3, 74, ""mi"", -96" & vbCrLf & "Units ""mi""", CallPrivate("GetCoordSys", """Conic, NAD 83"", 3, 74, 0, -96"))
+    End Sub
+
+    <Fact>
+    Public Sub UnknownUnitCodeIsReturnedUnquoted()
+        Assert.Equal("99", CallPrivate("UnitConvertor", "99"))
+    End Sub
+
+    <Fact>
+    Public Sub WorldFileExtensionIsFirstAndLastLetterThenW()
+        Assert.Equal("tfw", CallPrivate("WldExtesion", ".tif"))
+        Assert.Equal("jgw", CallPrivate("WldExtesion", ".jpeg"))
+    End Sub
+End Class
