@@ -117,7 +117,7 @@ Public Class frmMain
                     "Details (send to Support):" & vbLf & vbLf + ex.StackTrace)
                 Catch ex As Exception
                     ' Could not load the image - probably related to Windows file system permissions.
-                    MessageBox.Show("Cannot read the image: " + sFile.Substring(sFile.LastIndexOf("\"c)) + _
+                    MessageBox.Show("Cannot read the image: " + sFile.Substring(sFile.LastIndexOf(IO.Path.DirectorySeparatorChar)) + _
                     ". You may not have permission to read the file, or " + "it may be corrupt." + _
                     vbLf + vbLf + "Reported error: " + ex.Message)
                 End Try
