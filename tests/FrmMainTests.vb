@@ -41,6 +41,19 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
+    Public Sub CatalogueListsOnlyNamedEntriesAfterAGroupHeader()
+        Dim prj As String = IO.Path.Combine(folder, "test.prj")
+        IO.File.WriteAllText(prj, """Before any group"", 0, 7" & vbCrLf & """--- Mine ---"" note" & vbCrLf & "no quoted name, 0, 7" & vbCrLf & """Kept"", 0, 3" & vbCrLf)
+        For Each field As String In {"CSGColl", "CSColl"}
+            GetType(wld2tab.frmMain).GetField(field, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(form, New Collection)
+        Next
+        CallPrivate("ReadCS", prj)
+        CallPrivate("PopulateCSG")
+        Assert.Equal("Mine", Find(Of ComboBox)("cmbCSGroup").Text)
+        Assert.Equal({"Kept"}, Find(Of ComboBox)("cmbCSName").Items.Cast(Of Object).Select(Function(o) o.ToString()))
+    End Sub
+
+    <Fact>
     Public Sub ChoosingACategoryListsOnlyItsCoordinateSystems()
         Dim names = Find(Of ComboBox)("cmbCSName")
         Find(Of ComboBox)("cmbCSGroup").SelectedIndex = 2
