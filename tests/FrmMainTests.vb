@@ -24,6 +24,10 @@ Public Class FrmMainTests
         Return GetType(wld2tab.frmMain).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, args)
     End Function
 
+    Private Sub SetPrivate(ByVal name As String, ByVal value As Object)
+        GetType(wld2tab.frmMain).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(form, value)
+    End Sub
+
     Private Function WriteWorld(ByVal image As String, ByVal world As String) As String
         Dim path As String = IO.Path.Combine(folder, image)
         IO.File.WriteAllText(IO.Path.ChangeExtension(path, world), "2" & vbLf & "0" & vbLf & "0" & vbLf & "-2" & vbLf & "1000" & vbLf & "5000" & vbLf)
@@ -44,9 +48,8 @@ Public Class FrmMainTests
     Public Sub CatalogueListsOnlyNamedEntriesAfterAGroupHeader()
         Dim prj As String = IO.Path.Combine(folder, "test.prj")
         IO.File.WriteAllText(prj, """Before any group"", 0, 7" & vbCrLf & """--- Mine ---"" note" & vbCrLf & "no quoted name, 0, 7" & vbCrLf & """Kept"", 0, 3" & vbCrLf)
-        For Each field As String In {"CSGColl", "CSColl"}
-            GetType(wld2tab.frmMain).GetField(field, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(form, New Collection)
-        Next
+        SetPrivate("CSGColl", New Collection)
+        SetPrivate("CSColl", New Collection)
         CallPrivate("ReadCS", prj)
         CallPrivate("PopulateCSG")
         Assert.Equal("Mine", Find(Of ComboBox)("cmbCSGroup").Text)
@@ -76,7 +79,7 @@ Public Class FrmMainTests
         img.Wld = DirectCast(CallPrivate("GetWorldFile", path), wld2tab.WorldFile)
         Dim images As New Collection
         images.Add(img)
-        GetType(wld2tab.frmMain).GetField("IMGColl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(form, images)
+        SetPrivate("IMGColl", images)
         Find(Of ComboBox)("cmbCSGroup").SelectedIndex = 1
         Find(Of Button)("cmdCreateTab").PerformClick()
 
