@@ -99,17 +99,19 @@ Public Class frmMain
             For Each sFile As String In OpenFileDialog1.FileNames()
                 ' Each file has its own Try, so one unreadable image does not stop the rest.
                 Try
-                    Dim fs As New System.IO.FileStream(sFile, IO.FileMode.Open, IO.FileAccess.Read)
-                    ' validateImageData False lets the size be read without checking the whole
-                    ' image data.
-                    Dim image As System.Drawing.Image = System.Drawing.Image.FromStream(fs, False, False)
+                    Using fs As New System.IO.FileStream(sFile, IO.FileMode.Open, IO.FileAccess.Read)
+                        ' validateImageData False lets the size be read without checking the whole
+                        ' image data.
+                        Using image As System.Drawing.Image = System.Drawing.Image.FromStream(fs, False, False)
 
-                    oIMG = New IMG(sFile)
-                    oIMG.Width = image.Width
-                    oIMG.Height = image.Height
-                    oIMG.Wld = GetWorldFile(sFile)
+                            oIMG = New IMG(sFile)
+                            oIMG.Width = image.Width
+                            oIMG.Height = image.Height
+                            oIMG.Wld = GetWorldFile(sFile)
 
-                    IMGColl.Add(oIMG)
+                            IMGColl.Add(oIMG)
+                        End Using
+                    End Using
                 Catch ex As System.Security.SecurityException
                     ' The user lacks appropriate permissions to read files, discover paths, etc.
                     MessageBox.Show("Security error. Please contact your administrator for details." + vbLf + vbLf + _
