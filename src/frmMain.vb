@@ -192,6 +192,7 @@ Public Class frmMain
     Private Sub cmdCreateTab_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCreateTab.Click
         Dim oIMG As IMG
         Dim sCS As String
+        If cmbCSName.SelectedItem Is Nothing Then Exit Sub
         sCS = GetCoordSys(DirectCast(cmbCSName.SelectedItem, CS).CSValue)
         For Each oIMG In IMGColl
             ' Images without a valid world file are reported and skipped. The others are still

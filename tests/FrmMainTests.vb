@@ -91,6 +91,12 @@ Public Class FrmMainTests
         Assert.Contains("(1199,4901) (100,50) Label ""Point 4""" & vbCrLf, tab)
         Assert.EndsWith("CoordSys Earth Projection  8, 104, ""m"", 39, 0, 0.9996, 500000, 0" & vbCrLf & "Units ""m""" & vbCrLf, tab)
         Assert.Equal("Done.", Find(Of Label)("lblFiles").Text)
+
+        ' With no coordinate system listed, as when the catalogue is missing, nothing is written.
+        IO.File.Delete(IO.Path.Combine(folder, "map.tab"))
+        Find(Of ComboBox)("cmbCSName").Items.Clear()
+        Find(Of Button)("cmdCreateTab").PerformClick()
+        Assert.False(IO.File.Exists(IO.Path.Combine(folder, "map.tab")))
     End Sub
 
     <Fact>
