@@ -2,6 +2,9 @@ Public Class frmMain
     Dim CSColl As New Collection
     Dim CSGColl As New Collection
     Dim IMGColl As New Collection
+    ' World files are read and tab files written with a point before the decimals, whatever the
+    ' user's locale.
+    Dim Invariant As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         InitializeOpenFileDialog()
         Call InitializeCoordinateSystem()
@@ -157,17 +160,17 @@ Public Class frmMain
                         ' are ignored.
                         Select Case iCounter
                             Case 1
-                                oWLD.XRes = sLine ' Размер пикселэ по оси Х
+                                oWLD.XRes = Convert.ToDouble(sLine, Invariant) ' Размер пикселэ по оси Х
                             Case 2
-                                oWLD.XRot = sLine ' параметры вращения
+                                oWLD.XRot = Convert.ToDouble(sLine, Invariant) ' параметры вращения
                             Case 3
-                                oWLD.YRot = sLine
+                                oWLD.YRot = Convert.ToDouble(sLine, Invariant)
                             Case 4
-                                oWLD.YRes = sLine ' Размер пикселэ по оси У 
+                                oWLD.YRes = Convert.ToDouble(sLine, Invariant) ' Размер пикселэ по оси У 
                             Case 5
-                                oWLD.X = sLine ' координаты центра верхнего левого пикселэ
+                                oWLD.X = Convert.ToDouble(sLine, Invariant) ' координаты центра верхнего левого пикселэ
                             Case 6
-                                oWLD.Y = sLine
+                                oWLD.Y = Convert.ToDouble(sLine, Invariant)
                         End Select
                     Loop Until sLine Is Nothing
                     ' Valid is set whenever the file was read without an exception, even if it had
@@ -271,13 +274,13 @@ L0:
             ' off to reach its corner. With X=1000 and XRes=2 the corner is 999; with Y=5000 and
             ' YRes=-2 it is 5001, because YRes is normally negative.
             sTabString = sTabString & _
-            "(" & iX - dUX / 2 & "," & iY - dUY / 2 & ") (0,0) Label ""Point 1""," & vbCrLf
+            "(" & (iX - dUX / 2).ToString(Invariant) & "," & (iY - dUY / 2).ToString(Invariant) & ") (0,0) Label ""Point 1""," & vbCrLf
             sTabString = sTabString & _
-            "(" & iX2 - dUX / 2 & "," & iY - dUY / 2 & ") (" & iWidth & ",0) Label ""Point 2""," & vbCrLf
+            "(" & (iX2 - dUX / 2).ToString(Invariant) & "," & (iY - dUY / 2).ToString(Invariant) & ") (" & iWidth & ",0) Label ""Point 2""," & vbCrLf
             sTabString = sTabString & _
-            "(" & iX - dUX / 2 & "," & iY2 - dUY / 2 & ") (0," & iHeight & ") Label ""Point 3""," & vbCrLf
+            "(" & (iX - dUX / 2).ToString(Invariant) & "," & (iY2 - dUY / 2).ToString(Invariant) & ") (0," & iHeight & ") Label ""Point 3""," & vbCrLf
             sTabString = sTabString & _
-            "(" & iX2 - dUX / 2 & "," & iY2 - dUY / 2 & ") (" & iWidth & "," & iHeight & ") Label ""Point 4""" & vbCrLf
+            "(" & (iX2 - dUX / 2).ToString(Invariant) & "," & (iY2 - dUY / 2).ToString(Invariant) & ") (" & iWidth & "," & iHeight & ") Label ""Point 4""" & vbCrLf
             sTabString = sTabString & CS & vbCrLf
 
             sTabFilename = Replace(pIMG.ToString, IO.Path.GetExtension(pIMG.ToString), ".tab")

@@ -30,7 +30,7 @@ Public Class FrmMainTests
 
     Private Function WriteWorld(ByVal image As String, ByVal world As String) As String
         Dim path As String = IO.Path.Combine(folder, image)
-        IO.File.WriteAllText(IO.Path.ChangeExtension(path, world), "2" & vbLf & "0" & vbLf & "0" & vbLf & "-2" & vbLf & "1000" & vbLf & "5000" & vbLf)
+        IO.File.WriteAllText(IO.Path.ChangeExtension(path, world), "2" & vbLf & "0" & vbLf & "0" & vbLf & "-2" & vbLf & "1000.5" & vbLf & "5000.5" & vbLf)
         Return path
     End Function
 
@@ -68,7 +68,7 @@ Public Class FrmMainTests
     Public Sub OpeningReadsTheWorldFileBesideTheImage()
         Dim wld = DirectCast(CallPrivate("GetWorldFile", WriteWorld("map.tif", ".tfw")), wld2tab.WorldFile)
         Assert.True(wld.Valid)
-        Assert.Equal({2.0, 0, 0, -2.0, 1000.0, 5000.0}, {wld.XRes, wld.XRot, wld.YRot, wld.YRes, wld.X, wld.Y})
+        Assert.Equal({2.0, 0, 0, -2.0, 1000.5, 5000.5}, {wld.XRes, wld.XRot, wld.YRot, wld.YRes, wld.X, wld.Y})
         Assert.False(DirectCast(CallPrivate("GetWorldFile", IO.Path.Combine(folder, "none.tif")), wld2tab.WorldFile).Valid)
     End Sub
 
@@ -76,19 +76,26 @@ Public Class FrmMainTests
     Public Sub CreateTabWritesTheTabBesideTheImage()
         Dim path As String = WriteWorld("map.jpg", ".jgw")
         Dim img As New wld2tab.IMG(path) With {.Width = 100, .Height = 50}
-        img.Wld = DirectCast(CallPrivate("GetWorldFile", path), wld2tab.WorldFile)
         Dim images As New Collection
         images.Add(img)
         SetPrivate("IMGColl", images)
         Find(Of ComboBox)("cmbCSGroup").SelectedIndex = 1
-        Find(Of Button)("cmdCreateTab").PerformClick()
+        ' A locale with a decimal comma changes neither the world file read nor the tab written.
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            img.Wld = DirectCast(CallPrivate("GetWorldFile", path), wld2tab.WorldFile)
+            Find(Of Button)("cmdCreateTab").PerformClick()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
 
         Dim tab As String = IO.File.ReadAllText(IO.Path.Combine(folder, "map.tab"))
         Assert.Contains("File ""map.jpg""", tab)
-        Assert.Contains("(999,5001) (0,0) Label ""Point 1""," & vbCrLf, tab)
-        Assert.Contains("(1199,5001) (100,0) Label ""Point 2""," & vbCrLf, tab)
-        Assert.Contains("(999,4901) (0,50) Label ""Point 3""," & vbCrLf, tab)
-        Assert.Contains("(1199,4901) (100,50) Label ""Point 4""" & vbCrLf, tab)
+        Assert.Contains("(999.5,5001.5) (0,0) Label ""Point 1""," & vbCrLf, tab)
+        Assert.Contains("(1199.5,5001.5) (100,0) Label ""Point 2""," & vbCrLf, tab)
+        Assert.Contains("(999.5,4901.5) (0,50) Label ""Point 3""," & vbCrLf, tab)
+        Assert.Contains("(1199.5,4901.5) (100,50) Label ""Point 4""" & vbCrLf, tab)
         Assert.EndsWith("CoordSys Earth Projection  8, 104, ""m"", 39, 0, 0.9996, 500000, 0" & vbCrLf & "Units ""m""" & vbCrLf, tab)
         Assert.Equal("Done.", Find(Of Label)("lblFiles").Text)
 
