@@ -211,9 +211,9 @@ Public Class frmMain
     End Sub
 
     Private Function GetCoordSys(ByVal CSValue As String) As String
-        ' Any failure below, such as a missing field, jumps to L0, which returns the raw
+        ' Any failure below, such as a missing field, jumps to ErrorHandler, which returns the raw
         ' projection without a Units line.
-        On Error GoTo L0
+        On Error GoTo ErrorHandler
         Dim sa0() As String
         ' The part after the quoted name is split on ", " (comma and space). Field 0 is the
         ' projection type. For earth projections field 2 is the unit code: "8, 104, 7, ..." gives
@@ -236,7 +236,7 @@ Public Class frmMain
                 Return "CoordSys Earth Projection " & Join(sa0, ", ")
             End If
         End If
-L0:
+ErrorHandler:
         MsgBox("Error convert CoordSys" & vbCrLf & CSValue)
         Return "CoordSys Earth Projection " & Join(sa0, ", ")
 
